@@ -354,6 +354,65 @@ Module Module1
     End Sub
 
     ''' <summary>
+    ''' Loads course file Open_Fnm into the course arrays, slots 1 to CGcon. It has the layout of a
+    ''' shape file, picked by the first line's length as in RECﾌｧｲﾙ選択; records 1 and 2 are headers,
+    ''' and every record from 3 on is one course entry. Any other length shows a message and keeps
+    ''' the course loaded before.
+    ''' </summary>
+    Sub ｺｰｽﾌｧｲﾙ選択()
+        Dim ln1 As String, ln As Long, nn As Long
+        FileOpen(1, Open_Fnm, OpenMode.Input, OpenAccess.Default, OpenShare.Shared, -1)
+        ln1 = LineInput(1)
+        FileClose(1)
+        If ln1.Length = 98 Then
+           FileOpen(8, Open_Fnm, OpenMode.Random, OpenAccess.Default, OpenShare.Default, Len(DatP_old))
+           nn = LOF(8) \ Len(DatP_old)
+           CGcon = 0
+           For ln = 3 To nn
+              FileGet(8, DatP_old, ln)
+              ｺｰｽ要素(DatP_old.KIND_old, DatP_old.CGC_old, DatP_old.X1P_old, DatP_old.Y1P_old, DatP_old.Z1P_old, DatP_old.X2P_old, DatP_old.Y2P_old, DatP_old.Z2P_old)
+           Next ln
+           FileClose(8)
+        ElseIf ln1.Length = 200 Then
+           FileOpen(8, Open_Fnm, OpenMode.Random, OpenAccess.Default, OpenShare.Default, Len(DatP))
+           nn = LOF(8) \ Len(DatP)
+           CGcon = 0
+           For ln = 3 To nn
+              FileGet(8, DatP, ln)
+              ｺｰｽ要素(DatP.KIND, DatP.CGC, DatP.X1P, DatP.Y1P, DatP.Z1P, DatP.X2P, DatP.Y2P, DatP.Z2P)
+           Next ln
+           FileClose(8)
+        Else
+           MsgBox("ﾌｧｲﾙ１行文字数異常：" & Open_Fnm)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds one course entry: kind 2 is a line from the first point to the second, kind 18 a label
+    ''' Trim(Z2P) at the first point, and kind 1 a point. A point or label keeps its first point as
+    ''' its second too.
+    ''' </summary>
+    Sub ｺｰｽ要素(KIND As String, CGC As String, X1P As String, Y1P As String, Z1P As String, X2P As String, Y2P As String, Z2P As String)
+        CGcon = CGcon + 1
+        CGopt(CGcon) = CInt(KIND)
+        CGcol(CGcon) = CInt(CGC)
+        orgCGx1(CGcon) = CDbl(X1P)
+        orgCGy1(CGcon) = CDbl(Y1P)
+        orgCGz1(CGcon) = CDbl(Z1P)
+        orgCGx2(CGcon) = orgCGx1(CGcon)
+        orgCGy2(CGcon) = orgCGy1(CGcon)
+        orgCGz2(CGcon) = orgCGz1(CGcon)
+        CGtxt(CGcon) = ""
+        If CGopt(CGcon) = 2 Then
+           orgCGx2(CGcon) = CDbl(X2P)
+           orgCGy2(CGcon) = CDbl(Y2P)
+           orgCGz2(CGcon) = CDbl(Z2P)
+        ElseIf CGopt(CGcon) = 18 Then
+           CGtxt(CGcon) = Trim(Z2P)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Draws the driver's view into PictureBox1 and the two side views into PictureBox2 and
     ''' PictureBox3, using the camera-space copies CG1, CG2 and CG3. It makes new bitmaps on every
     ''' call.
