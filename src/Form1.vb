@@ -100,7 +100,9 @@ Public Class Form1
         再生View = Array.IndexOf(再生Button(), sender)
     End Sub
 
-    Private Sub PictureBox5_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox5.MouseWheel
+    Private Sub Form1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseWheel
+        ' ﾎｲｰﾙはﾌｫｰｶｽのあるｺﾝﾄﾛｰﾙからﾌｫｰﾑに来るので、ｶｰｿﾙが全体図の上にある時だけ拡大縮小する
+        If Not PictureBox5.ClientRectangle.Contains(PictureBox5.PointToClient(Cursor.Position)) Then Exit Sub
         If e.Delta > 0 Then
             GZoom = GZoom * 1.25
         Else
@@ -142,8 +144,9 @@ Public Class Form1
         文字表示非表示 = IIf(CheckBox12.Checked, 1, 0)
     End Sub
 
-    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        Select Case e.KeyCode
+    Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        ' 矢印ｷｰはﾎﾞﾀﾝやｽｸﾛｰﾙﾊﾞｰが先に使ってしまうので、ﾌｫｰﾑで先に受けて車0を動かす
+        Select Case keyData
             Case Keys.Up
                 Speed = Speed + 10
             Case Keys.Down
@@ -153,8 +156,8 @@ Public Class Form1
             Case Keys.Right
                 Handling = Handling - 1
             Case Else
-                Exit Sub
+                Return MyBase.ProcessCmdKey(msg, keyData)
         End Select
-        e.Handled = True
-    End Sub
+        Return True
+    End Function
 End Class

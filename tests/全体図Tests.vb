@@ -9,6 +9,10 @@ Public Class 全体図Tests
         発生(f.PictureBox5, "OnMouseDown", New MouseEventArgs(b, 1, x, y, 0))
     End Sub
 
+    Private Sub キー(f As Form1, k As Keys)
+        GetType(Form1).GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {New Message(), k})
+    End Sub
+
     <Fact>
     Sub J6_左ｸﾘｯｸで近い端点を中心にし_右ｸﾘｯｸで目標の印を付ける()
         Dim f As Form1 = 開始()
@@ -36,10 +40,15 @@ Public Class 全体図Tests
         ｺｰｽ読込(Rec(True, 2, 1, 0, 0, 0, 100000, 0, 0), Rec(True, 2, 2, 0, 0, 0, 0, 0, 100000))
         Tick(f)
         Assert.Equal(0, 色(f.PictureBox5, 440, 160))
-        発生(f.PictureBox5, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 320, 160, 120))
+        ' the wheel reaches the form from the focused control; it zooms only over the overview
+        Cursor.Position = f.PointToScreen(New Point(1000, 700))
+        発生(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
+        Assert.Equal(1, GZoom, 6)
+        Cursor.Position = f.PictureBox5.PointToScreen(New Point(320, 160))
+        発生(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
         Tick(f)
         Assert.Equal(Color.White.ToArgb(), 色(f.PictureBox5, 440, 160))
-        発生(f.PictureBox5, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 320, 160, -120))
+        発生(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120))
         Assert.Equal(1, GZoom, 6)
         ' turned 90 and tilted -90, seen from above: z runs right and x runs down the screen
         f.VScrollBar1.Value = -90
@@ -65,12 +74,12 @@ Public Class 全体図Tests
     Sub J9_矢印ｷｰで車0が進み_左へ曲がる()
         Dim f As Form1 = 開始()
         ｺｰｽ読込(Rec(True, 1, 1, 0, 0, 100, 0, 0, 0))
-        発生(f, "OnKeyDown", New KeyEventArgs(Keys.Up))
+        キー(f, Keys.Up)
         Tick(f)
         Assert.Equal(New Double() {0, 10}, New Double() {CarLocX(0), CarLocZ(0)})
         Assert.Equal(90, CG1z1(1), 6)
         Assert.Equal(0, CG1x1(1), 6)
-        発生(f, "OnKeyDown", New KeyEventArgs(Keys.Left))
+        キー(f, Keys.Left)
         Tick(f)
         Assert.Equal(1, CarAngY(0))
         Assert.Equal(-10 * Math.Sin(Math.PI / 180), CarLocX(0), 6)
