@@ -2,14 +2,15 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' 色ﾌｧｲﾙ RGB.csv: 1行1色 「色NO,R,G,B」
-        Dim ln As String, d() As String
+        Dim ln As String, d() As String, 色NO As Integer
         For Each ln In File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RGB.csv"))
             d = ln.Split(","c)
             If d.Length = 4 Then
-                RGB(0, CInt(d(0))) = CInt(d(0))
-                RGB(1, CInt(d(0))) = CInt(d(1))
-                RGB(2, CInt(d(0))) = CInt(d(2))
-                RGB(3, CInt(d(0))) = CInt(d(3))
+                色NO = CInt(d(0))
+                RGB(0, 色NO) = 色NO
+                RGB(1, 色NO) = CInt(d(1))
+                RGB(2, 色NO) = CInt(d(2))
+                RGB(3, 色NO) = CInt(d(3))
             End If
         Next
         PBoxX = PictureBox5.Width
@@ -80,15 +81,15 @@ Public Class Form1
     End Sub
 
     Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
-        Dim N As Integer, 対象 As Integer = 0
+        ' ﾁｪｯｸしてあり、ｺﾏのある走行だけを再生する
+        Dim N As Integer, 対象(7) As Integer, 箱() As CheckBox = 再生CheckBox(), ﾎﾞﾀﾝ() As Button = 再生Button()
         For N = 1 To 7
-            If 再生CheckBox()(N).Checked And RecC(N) > 0 Then 対象 = 対象 + 1
+            If 箱(N).Checked And RecC(N) > 0 Then 対象(N) = 1
         Next N
-        If 対象 = 0 Then Exit Sub
+        If 対象.Sum() = 0 Then Exit Sub
         For N = 1 To 7
-            再生(N) = 0
-            If 再生CheckBox()(N).Checked And RecC(N) > 0 Then 再生(N) = 1
-            再生Button()(N).Visible = (再生(N) = 1)
+            再生(N) = 対象(N)
+            ﾎﾞﾀﾝ(N).Visible = (再生(N) = 1)
         Next N
         再生con = 1
         再生FG = 1

@@ -360,31 +360,28 @@ Module Module1
     ''' the course loaded before.
     ''' </summary>
     Sub ｺｰｽﾌｧｲﾙ選択()
-        Dim ln1 As String, ln As Long, nn As Long
+        Dim ln1 As String, ln As Long, nn As Long, 旧 As Boolean
         FileOpen(1, Open_Fnm, OpenMode.Input, OpenAccess.Default, OpenShare.Shared, -1)
         ln1 = LineInput(1)
         FileClose(1)
-        If ln1.Length = 98 Then
-           FileOpen(8, Open_Fnm, OpenMode.Random, OpenAccess.Default, OpenShare.Default, Len(DatP_old))
-           nn = LOF(8) \ Len(DatP_old)
-           CGcon = 0
-           For ln = 3 To nn
+        If ln1.Length <> 98 And ln1.Length <> 200 Then
+           MsgBox("ﾌｧｲﾙ１行文字数異常：" & Open_Fnm)
+           Exit Sub
+        End If
+        旧 = (ln1.Length = 98)
+        FileOpen(8, Open_Fnm, OpenMode.Random, OpenAccess.Default, OpenShare.Default, If(旧, Len(DatP_old), Len(DatP)))
+        nn = LOF(8) \ If(旧, Len(DatP_old), Len(DatP))
+        CGcon = 0
+        For ln = 3 To nn
+           If 旧 Then
               FileGet(8, DatP_old, ln)
               ｺｰｽ要素(DatP_old.KIND_old, DatP_old.CGC_old, DatP_old.X1P_old, DatP_old.Y1P_old, DatP_old.Z1P_old, DatP_old.X2P_old, DatP_old.Y2P_old, DatP_old.Z2P_old)
-           Next ln
-           FileClose(8)
-        ElseIf ln1.Length = 200 Then
-           FileOpen(8, Open_Fnm, OpenMode.Random, OpenAccess.Default, OpenShare.Default, Len(DatP))
-           nn = LOF(8) \ Len(DatP)
-           CGcon = 0
-           For ln = 3 To nn
+           Else
               FileGet(8, DatP, ln)
               ｺｰｽ要素(DatP.KIND, DatP.CGC, DatP.X1P, DatP.Y1P, DatP.Z1P, DatP.X2P, DatP.Y2P, DatP.Z2P)
-           Next ln
-           FileClose(8)
-        Else
-           MsgBox("ﾌｧｲﾙ１行文字数異常：" & Open_Fnm)
-        End If
+           End If
+        Next ln
+        FileClose(8)
     End Sub
 
     ''' <summary>
