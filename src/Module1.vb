@@ -676,10 +676,15 @@ Module Module1
            End If
         Next I
         g1.Dispose()
+        f1.Dispose()
+        f2.Dispose()
+        If Form1.PictureBox1.Image IsNot Nothing Then Form1.PictureBox1.Image.Dispose()
         Form1.PictureBox1.Image = myBitmap1
         g2.Dispose()
+        If Form1.PictureBox2.Image IsNot Nothing Then Form1.PictureBox2.Image.Dispose()
         Form1.PictureBox2.Image = myBitmap2
         g3.Dispose()
+        If Form1.PictureBox3.Image IsNot Nothing Then Form1.PictureBox3.Image.Dispose()
         Form1.PictureBox3.Image = myBitmap3
         GC.Collect()
     End Sub
@@ -776,7 +781,7 @@ Module Module1
             wP1 = New Pen(Color.FromArgb(RGB(1, CGcol全(I)), RGB(2, CGcol全(I)), RGB(3, CGcol全(I))), W)
             wP2 = New Pen(Color.FromArgb(RGB(1, CGcol全(I)), RGB(2, CGcol全(I)), RGB(3, CGcol全(I))), 3)
             If CGopt全(I) = 2 Then
-                If CGcol(I) = 111 Then
+                If CGcol全(I) = 111 Then
                    If Form1.CheckBox13.Checked = True Then g.DrawLine(wP1, x1, y1, x2, y2)
                 Else
                    g.DrawLine(wP1, x1, y1, x2, y2)
@@ -810,6 +815,9 @@ Module Module1
             wP2.Dispose()
         Next I
         g.Dispose()
+        f3.Dispose()
+        f4.Dispose()
+        If Form1.PictureBox5.Image IsNot Nothing Then Form1.PictureBox5.Image.Dispose()
         Form1.PictureBox5.Image = myBitmap
         GC.Collect()
     End Sub
@@ -1010,6 +1018,9 @@ Module Module1
             End If
         Next I
         g.Dispose()
+        f1.Dispose()
+        f2.Dispose()
+        If Form1.PictureBox4.Image IsNot Nothing Then Form1.PictureBox4.Image.Dispose()
         Form1.PictureBox4.Image = myBitmap
         GC.Collect()
     End Sub
