@@ -6,7 +6,7 @@ Public Class 画面Tests
     End Sub
 
     <Fact>
-    Sub J1_起動で色と全体図の枠が決まり_最初のｺﾏに十字と車0の印が出る()
+    Sub 起動で色と全体図の枠が決まり_最初のｺﾏに十字と車0の印が出る()
         Dim f As Form1 = 開始()
         Assert.Equal(10, f.HScrollBar2.Value)
         Assert.Equal(Color.Black, f.PictureBox1.BackColor)
@@ -21,7 +21,7 @@ Public Class 画面Tests
     End Sub
 
     <Fact>
-    Sub J5_正面の線は透視の式どおりに描かれる()
+    Sub 正面の線は透視の式どおりに描かれる()
         Dim f As Form1 = 開始()
         ｺｰｽ読込(Rec(True, 2, 1, 400, 0, 2000, 400, 200, 2000))
         Tick(f)
@@ -44,7 +44,7 @@ Public Class 画面Tests
     <Theory>
     <InlineData(True)>
     <InlineData(False)>
-    Sub J4_ｺｰｽは両方の形式で点_線_文字を読む(新 As Boolean)
+    Sub ｺｰｽは両方の形式で点_線_文字を読む(新 As Boolean)
         開始()
         Open_Fnm = 形ﾌｧｲﾙ(新, Rec(新, 1, 3, 1, 2, 3, 0, 0, 0), Rec(新, 2, 4, 10, 20, 30, 40, 50, 60), Rec(新, 18, 18, -5, 6, 7, 0, 0, "START"))
         ｺｰｽﾌｧｲﾙ選択()
@@ -60,7 +60,7 @@ Public Class 画面Tests
     <Theory>
     <InlineData(True)>
     <InlineData(False)>
-    Sub J3_走行は両方の形式で形と軌跡を読む(新 As Boolean)
+    Sub 走行は両方の形式で形と軌跡を読む(新 As Boolean)
         Dim f As Form1 = 開始()
         走行読込(f, 3, 21, 新)
         Assert.Equal(2, CARcon(3))
@@ -75,7 +75,7 @@ Public Class 画面Tests
     End Sub
 
     <Fact>
-    Sub J6_ﾁｪｯｸした走行は最初のｺﾏで番号付きで全体図に出る()
+    Sub ﾁｪｯｸした走行は最初のｺﾏで番号付きで全体図に出る()
         Dim f As Form1 = 開始()
         走行読込(f, 2, 21)
         Tick(f)
@@ -88,7 +88,7 @@ Public Class 画面Tests
     End Sub
 
     <Fact>
-    Sub J7_再生で車が動き_短い走行から止まり_最後に終わる()
+    Sub 再生で車が動き_短い走行から止まり_最後に終わる()
         Dim f As Form1 = 開始()
         走行読込(f, 1, 21)
         走行読込(f, 2, 12)
@@ -117,7 +117,7 @@ Public Class 画面Tests
     End Sub
 
     <Fact>
-    Sub J7_再生なしのﾎﾞﾀﾝは何もしない()
+    Sub 再生なしのﾎﾞﾀﾝは何もしない()
         Dim f As Form1 = 開始()
         走行読込(f, 1, 12)
         f.CheckBox1.Checked = False
@@ -127,7 +127,7 @@ Public Class 画面Tests
     End Sub
 
     <Fact>
-    Sub J7_軌跡は再生につれて伸び_全部出ると色が変わる()
+    Sub 軌跡は再生につれて伸び_全部出ると色が変わる()
         Dim f As Form1 = 開始()
         走行読込(f, 1, 21)
         走行読込(f, 2, 12)
@@ -144,7 +144,7 @@ Public Class 画面Tests
     End Sub
 
     <Fact>
-    Sub J8_走行からの眺めは速さと高度を出す()
+    Sub 走行からの眺めは速さと高度を出す()
         Dim f As Form1 = 開始()
         走行読込(f, 1, 21)
         走行読込(f, 2, 21)

@@ -14,7 +14,7 @@ Public Class 全体図Tests
     End Sub
 
     <Fact>
-    Sub J6_左ｸﾘｯｸで近い端点を中心にし_右ｸﾘｯｸで目標の印を付ける()
+    Sub 左ｸﾘｯｸで近い端点を中心にし_右ｸﾘｯｸで目標の印を付ける()
         Dim f As Form1 = 開始()
         ' On screen the line runs from (320, 160) to (420, 110).
         ｺｰｽ読込(Rec(True, 2, 1, 0, 0, 0, 100000, 50000, 0))
@@ -35,7 +35,7 @@ Public Class 全体図Tests
     End Sub
 
     <Fact>
-    Sub J6_ﾎｲｰﾙで拡大縮小し_ｽｸﾛｰﾙで回して真上から見る()
+    Sub ﾎｲｰﾙで拡大縮小し_ｽｸﾛｰﾙで回して真上から見る()
         Dim f As Form1 = 開始()
         ｺｰｽ読込(Rec(True, 2, 1, 0, 0, 0, 100000, 0, 0), Rec(True, 2, 2, 0, 0, 0, 0, 0, 100000))
         Tick(f)
@@ -59,7 +59,7 @@ Public Class 全体図Tests
     End Sub
 
     <Fact>
-    Sub J6_小さい文字はﾁｪｯｸした時だけ出る()
+    Sub 小さい文字はﾁｪｯｸした時だけ出る()
         Dim f As Form1 = 開始()
         ｺｰｽ読込(Rec(True, 18, 5, 50000, 50000, 0, 0, 0, "WWWW"))
         Tick(f)
@@ -71,7 +71,7 @@ Public Class 全体図Tests
     End Sub
 
     <Fact>
-    Sub J9_矢印ｷｰで車0が進み_左へ曲がる()
+    Sub 矢印ｷｰで車0が進み_左へ曲がる()
         Dim f As Form1 = 開始()
         ｺｰｽ読込(Rec(True, 1, 1, 0, 0, 100, 0, 0, 0))
         キー(f, Keys.Up)
