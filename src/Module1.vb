@@ -189,7 +189,7 @@ Module Module1
     ''' </summary>
     Sub ﾌｧｲﾙ選択()
         Dim myOF As New OpenFileDialog()
-        Dim f_pos As String, fname as string
+        Dim fname As String
 
         myOF.Title = SrchTitl
         myOF.InitialDirectory = SrchDir
@@ -205,7 +205,6 @@ Module Module1
                 Flist(UBound(Flist)) = myOF.FileName
             Else
                 for each fname In myOF.FileNames
-                    f_pos = Path.GetFileName(fname)
                     ReDim Preserve Flist(UBound(Flist) + 1)
                     Flist(UBound(Flist)) = fname
                 next
@@ -425,8 +424,7 @@ Module Module1
         Dim g2 As Graphics = Graphics.FromImage(myBitmap2)
         Dim myBitmap3 As Bitmap = New Bitmap(Form1.PictureBox3.Width, Form1.PictureBox3.Height) ' 描画先ＰｉｃｔｕｒｅＢｏｘとサイズを合わせる
         Dim g3 As Graphics = Graphics.FromImage(myBitmap3)
-        Dim fs1 As Integer = 12
-        Dim f1 As New Font("MS UI Gothic", fs1)
+        Dim f1 As New Font("MS UI Gothic", 12)
         Dim f2 As New Font("MS UI Gothic", 8)
         Dim x1, x2, y1, y2 As Integer
         Dim x1d, x2d, y1d, y2d  As Double
@@ -696,8 +694,7 @@ Module Module1
         Dim myBitmap As Bitmap = New Bitmap(Form1.PictureBox5.Width, Form1.PictureBox5.Height) ' 描画先ＰｉｃｔｕｒｅＢｏｘとサイズを合わせる
 
         Dim g As Graphics = Graphics.FromImage(myBitmap)
-        Dim fs As Integer = 9
-        Dim f3 As New Font("MS UI Gothic", fs)
+        Dim f3 As New Font("MS UI Gothic", 9)
         Dim f4 As New Font("MS UI Gothic", 15)
 
         Dim I, x1, y1, x2, y2, W As Integer, wP3 As Pen
@@ -828,7 +825,7 @@ Module Module1
     ''' </summary>
     Sub DRAW_再生View()
         Dim I, J, x1, y1, x2, y2, W As Integer, CAgl As Double, Rgl As Double, Xa1 As Double, Xa2 As Double
-        Dim x1a, x2a, y1a, y2a, z1a, z2a As Double, x1b, x2b, y1b, y2b, z1b, z2b As Double, CGVN As Integer = 0
+        Dim x1a, x2a, y1a, y2a, z1a, z2a As Double, x1b, x2b, z1b, z2b As Double, CGVN As Integer = 0
         For I = 1 To CGcon
             CGVopt(I) = CGopt(I)
             CGVcol(I) = CGcol(I)
