@@ -928,14 +928,14 @@ Module Module1
         Dim f2 As New Font("MS UI Gothic", 8)
         Dim PBox4X, PBox4Y As Integer
         Dim Gentn4X, Gentn4Y As Integer
-        Dim x1d, x2d, y1d, y2d, GScale_As4 As Double
+        Dim x1d, x2d, y1d, y2d, GScale4 As Double
         Dim wP1 As Pen, wP2 As Pen
 
         PBox4X = Form1.PictureBox4.Width
         PBox4Y = Form1.PictureBox4.Height
         Gentn4X = PBox4X / 2
         Gentn4Y = PBox4Y / 2
-        GScale_As4 = 0.5
+        GScale4 = 0.5
 
         For I = 1 To CGcon + CGVN
             ' This uses the same front, side and near-plane rules as view 1 of DRAW, with scale
@@ -943,32 +943,32 @@ Module Module1
             If CGVz1(I) > 0 Or CGVz2(I) > 0 Then
                 If Math.Abs(CGVx1(I)) < CGVz1(I) * 2 Or Math.Abs(CGVx2(I)) < CGVz2(I) * 2 Then
                     If CGVz1(I) > 11.111 Then
-                        x1d = CGVx1(I) * GScale_As4 * ((Form1.HScrollBar2.Value) * 100 / CGVz1(I))
-                        y1d = CGVy1(I) * GScale_As4 * ((Form1.HScrollBar2.Value) * 100 / CGVz1(I))
+                        x1d = CGVx1(I) * GScale4 * ((Form1.HScrollBar2.Value) * 100 / CGVz1(I))
+                        y1d = CGVy1(I) * GScale4 * ((Form1.HScrollBar2.Value) * 100 / CGVz1(I))
                         x1 = Gentn4X + x1d
                         y1 = Gentn4Y - y1d
                     ElseIf CGVz1(I) < -11.111 Then
-                        x1d = (CGVx2(I) + (CGVx1(I) - CGVx2(I)) * CGVz2(I) / (CGVz2(I) - CGVz1(I))) * GScale_As4
-                        y1d = (CGVy2(I) + (CGVy1(I) - CGVy2(I)) * CGVz2(I) / (CGVz2(I) - CGVz1(I))) * GScale_As4
+                        x1d = (CGVx2(I) + (CGVx1(I) - CGVx2(I)) * CGVz2(I) / (CGVz2(I) - CGVz1(I))) * GScale4
+                        y1d = (CGVy2(I) + (CGVy1(I) - CGVy2(I)) * CGVz2(I) / (CGVz2(I) - CGVz1(I))) * GScale4
                         x1 = Gentn4X + x1d
                         y1 = Gentn4Y - y1d
                     Else
-                        x1 = Gentn4X + (CGVx1(I) * GScale_As4)
-                        y1 = Gentn4Y - (CGVy1(I) * GScale_As4)
+                        x1 = Gentn4X + (CGVx1(I) * GScale4)
+                        y1 = Gentn4Y - (CGVy1(I) * GScale4)
                     End If
                     If CGVz2(I) > 11.111 Then
-                        x2d = CGVx2(I) * GScale_As4 * ((Form1.HScrollBar2.Value) * 100 / CGVz2(I))
-                        y2d = CGVy2(I) * GScale_As4 * ((Form1.HScrollBar2.Value) * 100 / CGVz2(I))
+                        x2d = CGVx2(I) * GScale4 * ((Form1.HScrollBar2.Value) * 100 / CGVz2(I))
+                        y2d = CGVy2(I) * GScale4 * ((Form1.HScrollBar2.Value) * 100 / CGVz2(I))
                         x2 = Gentn4X + x2d
                         y2 = Gentn4Y - y2d
                     ElseIf CGVz2(I) < -11.111 Then
-                        x2d = (CGVx1(I) + (CGVx2(I) - CGVx1(I)) * CGVz1(I) / (CGVz1(I) - CGVz2(I))) * GScale_As4
-                        y2d = (CGVy1(I) + (CGVy2(I) - CGVy1(I)) * CGVz1(I) / (CGVz1(I) - CGVz2(I))) * GScale_As4
+                        x2d = (CGVx1(I) + (CGVx2(I) - CGVx1(I)) * CGVz1(I) / (CGVz1(I) - CGVz2(I))) * GScale4
+                        y2d = (CGVy1(I) + (CGVy2(I) - CGVy1(I)) * CGVz1(I) / (CGVz1(I) - CGVz2(I))) * GScale4
                         x2 = Gentn4X + x2d
                         y2 = Gentn4Y - y2d
                     Else
-                        x2 = Gentn4X + (CGVx2(I) * GScale_As4)
-                        y2 = Gentn4Y - (CGVy2(I) * GScale_As4)
+                        x2 = Gentn4X + (CGVx2(I) * GScale4)
+                        y2 = Gentn4Y - (CGVy2(I) * GScale4)
                     End If
 
                     If x1 >= 0 Or x2 >= 0 Then
