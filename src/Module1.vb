@@ -1662,8 +1662,7 @@ Module Module1
                         End If
                         If (再生(1) + 再生(2) + 再生(3) + 再生(4) + 再生(5) + 再生(6) + 再生(7)) = 0 Then
                             再生FG = 3
-                            ' &H0 is black as an OLE colour.
-                            Form1.Button16.ForeColor = System.Drawing.ColorTranslator.FromOle(&H0)
+                            Form1.Button16.ForeColor = Color.Black
                             Form1.GroupBox1.Visible = False
                             再生View = 0
                         End If
