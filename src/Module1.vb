@@ -359,7 +359,7 @@ Module Module1
     ''' the course loaded before.
     ''' </summary>
     Sub ｺｰｽﾌｧｲﾙ選択()
-        Dim ln1 As String, ln As Long, nn As Long, 旧 As Boolean
+        Dim ln1 As String, ln As Long, nn As Long, 旧 As Boolean, 長さ As Integer
         FileOpen(1, Open_Fnm, OpenMode.Input, OpenAccess.Default, OpenShare.Shared, -1)
         ln1 = LineInput(1)
         FileClose(1)
@@ -368,8 +368,9 @@ Module Module1
            Exit Sub
         End If
         旧 = (ln1.Length = 98)
-        FileOpen(8, Open_Fnm, OpenMode.Random, OpenAccess.Default, OpenShare.Default, If(旧, Len(DatP_old), Len(DatP)))
-        nn = LOF(8) \ If(旧, Len(DatP_old), Len(DatP))
+        長さ = If(旧, Len(DatP_old), Len(DatP))
+        FileOpen(8, Open_Fnm, OpenMode.Random, OpenAccess.Default, OpenShare.Default, 長さ)
+        nn = LOF(8) \ 長さ
         CGcon = 0
         For ln = 3 To nn
            If 旧 Then
